@@ -7,7 +7,7 @@ Public Class Request
     ''' Returns the text after the first "Key=" up to the next "&amp;", or to the end. For
     ''' "a=1&amp;b=2" with key "b" the result is "2". Empty content or a missing key gives "".
     ''' </summary>
-    Function Keys(Content As String, Key As String)
+    Function Keys(Content As String, Key As String) As String
         Dim Num As Integer = Key.Length + 1
         Dim s, s1 As String
         Dim n As Integer

@@ -1,8 +1,8 @@
 ''' <summary>Both GetPage overloads against a page this test serves on the loopback address.</summary>
 Public Class DownWebCodeTests
 
-    ''' <summary>Serves Body once with the given content type on a free port; returns its address.</summary>
-    Private Shared Function Serve(Body As Byte(), ContentType As String) As String
+    ''' <summary>Serves Body once with the given content type on a free port, until the listener is closed.</summary>
+    Private Shared Function Serve(Body As Byte(), ContentType As String) As HttpListener
         Dim Probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
         Probe.Start()
         Dim Url = "http://127.0.0.1:" & CType(Probe.LocalEndpoint, IPEndPoint).Port & "/page/"
@@ -16,21 +16,22 @@ Public Class DownWebCodeTests
                                      Context.Response.ContentLength64 = Body.Length
                                      Context.Response.OutputStream.Write(Body, 0, Body.Length)
                                      Context.Response.Close()
-                                     Listener.Stop()
                                  End Sub)
-        Return Url
+        Return Listener
     End Function
 
     <Fact>
     Public Sub GetPageDecodesByTheCharsetNamed()
-        Dim Url = Serve(Encoding.GetEncoding("gb2312").GetBytes("服务器登陆安全"), "text/plain")
-        Assert.Equal("服务器登陆安全", New ServerSecurity.DownWebCode().GetPage(Url, "gb2312", ServerSecurity.DownWebCode.SendTypes.SendPost))
+        Using Listener = Serve(Encoding.GetEncoding("gb2312").GetBytes("服务器登陆安全"), "text/plain")
+            Assert.Equal("服务器登陆安全", New ServerSecurity.DownWebCode().GetPage(Listener.Prefixes.First, "gb2312", ServerSecurity.DownWebCode.SendTypes.SendPost))
+        End Using
     End Sub
 
     <Fact>
     Public Sub GetPageWithWebClientDecodesUtf8()
-        Dim Url = Serve(Encoding.UTF8.GetBytes("服务器登陆安全"), "text/plain")
-        Assert.Equal("服务器登陆安全", New ServerSecurity.DownWebCode().GetPage(Url, ServerSecurity.DownWebCode.CharSetTypes.UTF8))
+        Using Listener = Serve(Encoding.UTF8.GetBytes("服务器登陆安全"), "text/plain")
+            Assert.Equal("服务器登陆安全", New ServerSecurity.DownWebCode().GetPage(Listener.Prefixes.First, ServerSecurity.DownWebCode.CharSetTypes.UTF8))
+        End Using
     End Sub
 
 End Class

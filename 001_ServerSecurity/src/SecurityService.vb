@@ -42,15 +42,22 @@ Public Class SecurityService
         Listener.Stop()
     End Sub
 
-    Private Function Config(Key As String) As String
-        Return Request.Keyss(File.ReadAllText(ConfigFile, Encoding.Default), Key)
+    ''' <summary>The config file's text, or "" before it is first written.</summary>
+    Private Function ConfigText() As String
+        Return If(File.Exists(ConfigFile), File.ReadAllText(ConfigFile, Encoding.Default), "")
+    End Function
+
+    ''' <summary>One key of the config, from Current when the caller has read the text already.</summary>
+    Private Function Config(Key As String, Optional Current As String = Nothing) As String
+        Return Request.Keyss(If(Current, ConfigText()), Key)
     End Function
 
     ''' <summary>Writes every key, taking the changed ones from Changes and the rest from the file.</summary>
     Private Sub SaveConfig(Changes As Dictionary(Of String, String))
+        Dim Current = ConfigText()
         Dim Text As New StringBuilder
         For Each Key In ConfigKeys
-            Text.Append(Key & "=" & If(Changes.ContainsKey(Key), Changes(Key), Config(Key)) & vbCrLf)
+            Text.Append(Key & "=" & If(Changes.ContainsKey(Key), Changes(Key), Config(Key, Current)) & vbCrLf)
         Next
         File.WriteAllText(ConfigFile, Text.ToString, Encoding.Default)
     End Sub
@@ -94,9 +101,10 @@ Public Class SecurityService
                     Case "ChkTCPPass"
                         Return "action=连接服务端成功&Registered=未注册"
                     Case "ReadConfig"
-                        Return String.Join("&", From Key In ConfigKeys.Take(5) Select Key & "=" & Config(Key))
+                        Dim Current = ConfigText()
+                        Return String.Join("&", From Key In ConfigKeys.Take(5) Select Key & "=" & Config(Key, Current))
                     Case "SetConfig"
-                        SaveConfig(ConfigKeys.Take(5).ToDictionary(Function(Key) Key, Function(Key) CStr(Request.Keys(Message, Key))))
+                        SaveConfig(ConfigKeys.Take(5).ToDictionary(Function(Key) Key, Function(Key) Request.Keys(Message, Key)))
                         Return SetPortRule("配置文件保存成功")
                     Case "UserList"
                         Dim List As New StringBuilder
@@ -159,9 +167,10 @@ Public Class SecurityService
     ''' <summary>Logs off each session whose account, or client name when CheckClient is 1, is not allowed.</summary>
     Private Sub CheckSessions()
         SyncLock Me
-            Dim AllowUsreName = Config("AllowUsreName")
-            Dim ClientList = Config("ClientList").Split(","c)
-            Dim CheckClient = Config("CheckClient") = "1"
+            Dim Current = ConfigText()
+            Dim AllowUsreName = Config("AllowUsreName", Current)
+            Dim ClientList = Config("ClientList", Current).Split(","c)
+            Dim CheckClient = Config("CheckClient", Current) = "1"
             For Each User In New PCLoginUserInfo().ComputerLoginUserInfoList
                 If User Is Nothing OrElse User.UserName = "" Then Continue For
                 If (AllowUsreName <> "AllAdmin" AndAlso Not AllowUsreName.Split(","c).Contains(User.UserName, StringComparer.OrdinalIgnoreCase)) OrElse

@@ -59,7 +59,7 @@ Public Class ServerTests
 
     <Fact>
     Public Sub UserListGivesEverySession()
-        Server.WriteTable("sessions", "1|RDP-Tcp#1|Administrator|OFFICE-PC", "2||bob|HOME-PC", "65536|RDP-Tcp||")
+        Server.WriteTable("sessions", "1|RDP-Tcp#1|Administrator|OFFICE-PC", "3|Idle", "2||bob|HOME-PC", "65536|RDP-Tcp||")
         Assert.Equal("Sid=1&UserName=Administrator&ClientUserName=OFFICE-PC&SessionType=RDP-Tcp#1|Sid=2&UserName=bob&ClientUserName=HOME-PC&SessionType=|", Server.Send("act=UserList&TCPPassWord=123456"))
     End Sub
 

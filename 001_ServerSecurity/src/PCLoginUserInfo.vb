@@ -229,7 +229,7 @@ Public Class PCLoginUserInfo
 
 
                     ' bytes is shared by the three queries and only holds the last result. A
-                    ' record is filled only when all three calls succeed.
+                    ' record is filled and added only when all three calls succeed.
                     bl = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSUserName, _tpw, bytes)
                     bl2 = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSClientName, _clientUserName, bytes)
                     bl3 = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSWinStationName, _sessionType, bytes)
@@ -244,13 +244,13 @@ Public Class PCLoginUserInfo
                                 ' The integer session number is stored as text, e.g. 2 becomes
                                 ' "2".
                                 ComputerLoginUserInfo.Sid = sessioninfo(i).SessionID
+                                ComputerLoginUserInfoList.Add(ComputerLoginUserInfo)
                             End If
                         End If
                     End If
 
                     ' Any exception for one session is swallowed, so the remaining sessions are
                     ' still processed.
-                    ComputerLoginUserInfoList.Add(ComputerLoginUserInfo)
 
                 Catch ex As Exception
 

@@ -2,7 +2,8 @@
    PCLoginUserInfo runs under Mono. The sessions are the rows of the table file
    $SECURITY_STATE/sessions (default /tmp/security-state/sessions), one a line:
    id<TAB>station name<TAB>user name<TAB>client name. An empty station name is a disconnected
-   session; logging a session off removes its row. Strings are char*, as Mono marshals them. */
+   session; a row that ends before a field, such as an idle session's with no user, fails the
+   query for it; logging a session off removes its row. Strings are char*, as Mono marshals them. */
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -12,7 +13,7 @@ typedef struct { int SessionID; char *pWinStationName; int state; } WTS_SESSION_
 enum { WTSActive = 0, WTSDisconnected = 4 };
 enum { WTSUserName = 5, WTSWinStationName = 6, WTSClientName = 10 };
 
-typedef struct { int id; char station[256], user[256], client[256]; } Row;
+typedef struct { int id, fields; char station[256], user[256], client[256]; } Row;
 
 static void table_path(char *path, size_t size) {
     const char *state = getenv("SECURITY_STATE");
@@ -41,6 +42,8 @@ static int read_rows(Row **rows) {
         char id[32];
         char *rest = field(line, id, sizeof id);
         row->id = atoi(id);
+        row->fields = 1;
+        for (char *c = line; *c; c++) row->fields += *c == '\t';
         rest = field(rest, row->station, sizeof row->station);
         rest = field(rest, row->user, sizeof row->user);
         field(rest, row->client, sizeof row->client);
@@ -80,7 +83,8 @@ int WTSQuerySessionInformation(void *hServer, int sessionId, int wtsInfoClass, c
         const char *value = wtsInfoClass == WTSUserName ? rows[i].user
                           : wtsInfoClass == WTSClientName ? rows[i].client
                           : wtsInfoClass == WTSWinStationName ? rows[i].station : NULL;
-        if (!value) break;
+        int column = wtsInfoClass == WTSWinStationName ? 2 : wtsInfoClass == WTSUserName ? 3 : 4;
+        if (!value || rows[i].fields < column) break;
         *ppBuffer = strdup(value);
         *pBytesReturned = (int)strlen(value) + 1;
         found = 1;
@@ -98,7 +102,12 @@ int WTSLogoffSession(int hServer, int64_t SessionId, int bWait) {
     FILE *file = fopen(path, "w");
     for (int i = 0; file && i < count; i++) {
         if (rows[i].id == SessionId) found = 1;
-        else fprintf(file, "%d\t%s\t%s\t%s\n", rows[i].id, rows[i].station, rows[i].user, rows[i].client);
+        else {
+            const char *values[] = { rows[i].station, rows[i].user, rows[i].client };
+            fprintf(file, "%d", rows[i].id);
+            for (int f = 1; f < rows[i].fields && f < 4; f++) fprintf(file, "\t%s", values[f - 1]);
+            fputc('\n', file);
+        }
     }
     if (file) fclose(file);
     free(rows);

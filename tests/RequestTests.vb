@@ -7,6 +7,7 @@ Public Class RequestTests
         Assert.Equal("1", Request.Keys("act=UserList&Sid=1&TCPPassWord=123456", "Sid"))
         Assert.Equal("123456", Request.Keys("act=UserList&Sid=1&TCPPassWord=123456", "TCPPassWord"))
         Assert.Equal("", Request.Keys("act=UserList&Sid=1", "UserName"))
+        Assert.Equal("", Request.Keys("act=UserList&Sid=1", "User"))
     End Sub
 
     <Fact>
@@ -15,6 +16,7 @@ Public Class RequestTests
         Assert.Equal("AllAdmin", Request.Keyss(Config, "AllowUsreName"))
         Assert.Equal("123456", Request.Keyss(Config, "TCPPassWord"))
         Assert.Equal("", Request.Keyss(Config, "ClientList"))
+        Assert.Equal("", Request.Keyss(Config, "TCPPass"))
     End Sub
 
     <Fact>
@@ -22,6 +24,7 @@ Public Class RequestTests
         Assert.Equal("a", Request.KeyF("x=a;y=b", "x", ";"))
         Assert.Equal("b", Request.KeyF("x=a;y=b", "y", ";"))
         Assert.Equal("", Request.KeyF("x=a;y=b", "z", ";"))
+        Assert.Equal("", Request.KeyF("x=a;y=b", "a", ";"))
     End Sub
 
 End Class

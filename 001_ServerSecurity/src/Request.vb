@@ -11,7 +11,7 @@ Public Class Request
         Dim Num As Integer = Key.Length + 1
         Dim s, s1 As String
         Dim n As Integer
-        If InStr(Content, Key) > 0 And Content <> "" Then
+        If InStr(Content, Key & "=") > 0 And Content <> "" Then
             s = Mid(Content, InStr(Content, Key & "=") + Num)
             n = InStr(s, "&")
             If n = 0 Then
@@ -33,7 +33,7 @@ Public Class Request
         Dim Num As Integer = Key.Length + 1
         Dim s, s1 As String
         Dim n As Integer
-        If InStr(Content, Key) > 0 And Content <> "" Then
+        If InStr(Content, Key & "=") > 0 And Content <> "" Then
             s = Mid(Content, InStr(Content, Key & "=") + Num)
             n = InStr(s, Chr(13) & Chr(10))
             If n = 0 Then
@@ -56,7 +56,7 @@ Public Class Request
         Dim Num As Integer = Key.Length + 1
         Dim s, s1 As String
         Dim n As Integer
-        If InStr(Content, Key) > 0 And Content <> "" Then
+        If InStr(Content, Key & "=") > 0 And Content <> "" Then
             s = Mid(Content, InStr(Content, Key & "=") + Num)
             n = InStr(s, Separator)
             If n = 0 Then

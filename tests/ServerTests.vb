@@ -43,12 +43,13 @@ Public Class ServerTests
 
     <Fact>
     Public Sub ChangeTcpPwdReplacesThePasswordOverARestart()
-        Assert.DoesNotContain("Err", Server.Send("act=ChangeTcpPwd&NewTCPPass=abc&TCPPassWord=123456"))
+        Assert.DoesNotContain("Err", Server.Send("act=ChangeTcpPwd&NewTCPPass=" & Uri.EscapeDataString("a&b") & "&TCPPassWord=123456"))
         Assert.StartsWith("Err", Server.Send("act=ReadConfig&TCPPassWord=123456"))
+        Assert.Contains("TCPPassWord=a&b" & vbCrLf, File.ReadAllText(Path.Combine(ServerHost.Folder, "ServerSecurity.ini")))
         Server.Kill()
         Server.Start()
         Assert.StartsWith("Err", Server.Send("act=ReadConfig&TCPPassWord=123456"))
-        Assert.DoesNotContain("Err", Server.Send("act=ReadConfig&TCPPassWord=abc"))
+        Assert.DoesNotContain("Err", Server.Send("act=ReadConfig&TCPPassWord=" & Uri.EscapeDataString("a&b")))
     End Sub
 
     <Fact>
@@ -81,9 +82,9 @@ Public Class ServerTests
     <Fact>
     Public Sub ChangeAdminPwdSetsAKnownAccountsPasswordOnly()
         Server.WriteTable("accounts", "Administrator|old", "bob|old")
-        Assert.DoesNotContain("Err", Server.Send("act=ChangeAdminPwd&AdminUserName=bob&AdminPassWord=new pass&TCPPassWord=123456"))
+        Assert.DoesNotContain("Err", Server.Send("act=ChangeAdminPwd&AdminUserName=bob&AdminPassWord=" & Uri.EscapeDataString("new p&ss=1") & "&TCPPassWord=123456"))
         Assert.StartsWith("Err", Server.Send("act=ChangeAdminPwd&AdminUserName=nobody&AdminPassWord=x&TCPPassWord=123456"))
-        Assert.Equal("Administrator|old" & vbLf & "bob|new pass" & vbLf, Server.ReadTable("accounts"))
+        Assert.Equal("Administrator|old" & vbLf & "bob|new p&ss=1" & vbLf, Server.ReadTable("accounts"))
     End Sub
 
     <Fact>

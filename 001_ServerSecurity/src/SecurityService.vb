@@ -96,7 +96,7 @@ Public Class SecurityService
     Private Function Answer(Message As String) As String
         SyncLock Me
             Try
-                If Request.Keys(Message, "TCPPassWord") <> Config("TCPPassWord") Then Return "Err通讯密码错误"
+                If Uri.UnescapeDataString(Request.Keys(Message, "TCPPassWord")) <> Config("TCPPassWord") Then Return "Err通讯密码错误"
                 Select Case Request.Keys(Message, "act")
                     Case "ChkTCPPass"
                         Return "action=连接服务端成功&Registered=未注册"
@@ -118,11 +118,11 @@ Public Class SecurityService
                         If PCLoginUserInfo.TSControl.WTSLogoffSession(0, Request.Keys(Message, "sid"), False) Then Return "用户已注销"
                         Return "Err注销用户失败"
                     Case "ChangeAdminPwd"
-                        Return RunCommand("net.exe", "user """ & Request.Keys(Message, "AdminUserName") & """ """ & Request.Keys(Message, "AdminPassWord") & """", "管理员密码修改成功")
+                        Return RunCommand("net.exe", "user """ & Request.Keys(Message, "AdminUserName") & """ """ & Uri.UnescapeDataString(Request.Keys(Message, "AdminPassWord")) & """", "管理员密码修改成功")
                     Case "shutdown"
                         Return RunCommand("shutdown.exe", "-r -t 0", "服务器正在重启")
                     Case "ChangeTcpPwd"
-                        SaveConfig(New Dictionary(Of String, String) From {{"TCPPassWord", Request.Keys(Message, "NewTCPPass")}})
+                        SaveConfig(New Dictionary(Of String, String) From {{"TCPPassWord", Uri.UnescapeDataString(Request.Keys(Message, "NewTCPPass"))}})
                         Return "通讯密码修改成功"
                     Case "firewallstauts"
                         Select Case Request.Keys(Message, "firewall")

@@ -6,7 +6,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在读取配置文件..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=ReadConfig&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=ReadConfig&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
 
         If InStr(tcp, "Err") > 0 Then
             MsgBox(Replace(tcp, "Err", ""))
@@ -29,7 +29,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在保存配置文件..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=SetConfig&AllowUsreName=" & AllowUsreName.Text & "&CheckClient=" & IIf(CheckClient.SelectedItem = "是", "1", "0") & "&ClientList=" & ClientList.Text & "&AllowIPList=" & AllowIPList.Text & "&TCPPassWord=" & TCPPassWord.Text & "&MstscProt=" & MstscProt.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=SetConfig&AllowUsreName=" & AllowUsreName.Text & "&CheckClient=" & IIf(CheckClient.SelectedItem = "是", "1", "0") & "&ClientList=" & ClientList.Text & "&AllowIPList=" & AllowIPList.Text & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text) & "&MstscProt=" & MstscProt.Text, ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = "配置文件保存完成"
     End Sub
@@ -40,7 +40,7 @@ Public Class Main
         ListView1.Items.Clear()
         Dim tcp As String
         Dim ls() As String
-        tcp = Sockets.TcpSocket("act=UserList&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=UserList&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         If InStr(tcp, "Err") > 0 Then
             MsgBox(Replace(tcp, "Err", ""))
         ElseIf InStr(tcp, "|") > 0 Then
@@ -66,7 +66,7 @@ Public Class Main
                 ToolStripStatusLabel1.Text = "正在让用户与服务器断开连接..."
                 Application.DoEvents()
                 Dim tcp As String
-                tcp = Sockets.TcpSocket("act=Tsdiscon&sid=" & ListView1.SelectedItems.Item(0).Text & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+                tcp = Sockets.TcpSocket("act=Tsdiscon&sid=" & ListView1.SelectedItems.Item(0).Text & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
                 MsgBox(Replace(tcp, "Err", ""))
                 If InStr(tcp, "Err") = 0 Then
                     ListView1.SelectedItems.Item(0).SubItems.Item(3).Text = ""
@@ -84,7 +84,7 @@ Public Class Main
             ToolStripStatusLabel1.Text = "正在让服务器注销用户..."
             Application.DoEvents()
             Dim tcp As String
-            tcp = Sockets.TcpSocket("act=Logoff&sid=" & ListView1.SelectedItems.Item(0).Text & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+            tcp = Sockets.TcpSocket("act=Logoff&sid=" & ListView1.SelectedItems.Item(0).Text & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
             MsgBox(Replace(tcp, "Err", ""))
             If InStr(tcp, "Err") = 0 Then ListView1.SelectedItems.Item(0).Remove()
             ToolStripStatusLabel1.Text = "服务器注销用户完成"
@@ -101,7 +101,7 @@ Public Class Main
             NewPassWord = InputBox("请输入新的密码", "修改管理员密码")
             If NewPassWord <> "" Then
                 Dim tcp As String
-                tcp = Sockets.TcpSocket("act=ChangeAdminPwd&AdminUserName=" & ListView1.SelectedItems.Item(0).SubItems.Item(1).Text & "&AdminPassWord=" & NewPassWord & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+                tcp = Sockets.TcpSocket("act=ChangeAdminPwd&AdminUserName=" & ListView1.SelectedItems.Item(0).SubItems.Item(1).Text & "&AdminPassWord=" & Uri.EscapeDataString(NewPassWord) & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
                 MsgBox(Replace(tcp, "Err", ""))
             End If
             ToolStripStatusLabel1.Text = "用户密码修改完成"
@@ -118,7 +118,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在修改用户密码"
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=ChangeAdminPwd&AdminUserName=" & UserName.Text & "&AdminPassWord=" & PassWord.Text & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=ChangeAdminPwd&AdminUserName=" & UserName.Text & "&AdminPassWord=" & Uri.EscapeDataString(PassWord.Text) & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = "用户密码修改完成"
     End Sub
@@ -129,7 +129,7 @@ Public Class Main
             Exit Sub
         End If
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=ChkTCPPass&NewTCPPass=" & TCPPassWord.Text & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=ChkTCPPass&NewTCPPass=" & Uri.EscapeDataString(TCPPassWord.Text) & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         If InStr(tcp, "Err") = 0 Then
             ToolStripStatusLabel1.Text = Request.Keys(tcp, "action")
             Dim SaveConfig As String = ServerIP.Text + "," + TCPPassWord.Text
@@ -157,7 +157,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在重启服务器中..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=shutdown" & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=shutdown" & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub
@@ -169,7 +169,7 @@ Public Class Main
         Dim NewTcpPass As String
         NewTcpPass = InputBox("请输入新的通讯密码", "修改通讯密码")
         If NewTcpPass = "" Then ToolStripStatusLabel1.Text = "" : Exit Sub
-        tcp = Sockets.TcpSocket("act=ChangeTcpPwd&NewTCPPass=" & NewTcpPass & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=ChangeTcpPwd&NewTCPPass=" & Uri.EscapeDataString(NewTcpPass) & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub
@@ -178,7 +178,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在开启防火墙..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=firewallstauts&firewall=Startfirewall" & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=firewallstauts&firewall=Startfirewall" & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub
@@ -187,7 +187,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在关闭防火墙..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=firewallstauts&firewall=Stopfirewall" & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=firewallstauts&firewall=Stopfirewall" & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub
@@ -196,7 +196,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在停止服务端..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=ClientStopService&ClientStopService=停止服务" & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=ClientStopService&ClientStopService=停止服务" & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub
@@ -209,7 +209,7 @@ Public Class Main
         ToolStripStatusLabel1.Text = "正在停止服务端..."
         Application.DoEvents()
         Dim tcp As String
-        tcp = Sockets.TcpSocket("act=Registered&SoftUserName=" & SoftUserName.Text & "&SoftPassWord=" & SoftPassWord.Text & "&TCPPassWord=" & TCPPassWord.Text, ServerIP.Text, 60000)
+        tcp = Sockets.TcpSocket("act=Registered&SoftUserName=" & SoftUserName.Text & "&SoftPassWord=" & SoftPassWord.Text & "&TCPPassWord=" & Uri.EscapeDataString(TCPPassWord.Text), ServerIP.Text, 60000)
         MsgBox(Replace(tcp, "Err", ""))
         ToolStripStatusLabel1.Text = tcp
     End Sub

@@ -145,7 +145,7 @@ Public Class Main
         If My.Computer.FileSystem.FileExists(Application.StartupPath + "\config.db") = True Then
             Dim ConFig As String = My.Computer.FileSystem.ReadAllText(Application.StartupPath + "\config.db", System.Text.Encoding.Default)
             If InStr(ConFig, ",") > 0 Then
-                Dim loadconfig As Array = Split(ConFig, ",")
+                Dim loadconfig As Array = Split(ConFig, ",", 2)
                 ServerIP.Text = loadconfig(0)
                 TCPPassWord.Text = loadconfig(1)
             End If

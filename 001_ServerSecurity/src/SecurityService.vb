@@ -109,7 +109,7 @@ Public Class SecurityService
                     Case "UserList"
                         Dim List As New StringBuilder
                         For Each User In New PCLoginUserInfo().ComputerLoginUserInfoList
-                            If User IsNot Nothing Then List.Append("Sid=" & User.Sid & "&UserName=" & User.UserName & "&ClientUserName=" & User.ClientUserName & "&SessionType=" & User.SessionType & "|")
+                            List.Append("Sid=" & User.Sid & "&UserName=" & User.UserName & "&ClientUserName=" & User.ClientUserName & "&SessionType=" & User.SessionType & "|")
                         Next
                         Return List.ToString
                     Case "Tsdiscon"
@@ -160,8 +160,9 @@ Public Class SecurityService
 
     ''' <summary>Lets only the AllowIPList addresses reach the remote desktop port MstscProt.</summary>
     Private Function SetPortRule(Done As String) As String
+        Dim Current = ConfigText()
         RunCommand("netsh.exe", "advfirewall firewall delete rule name=ServerSecurity", "")
-        Return RunCommand("netsh.exe", "advfirewall firewall add rule name=ServerSecurity dir=in action=allow protocol=TCP localport=" & Config("MstscProt") & " remoteip=" & Config("AllowIPList"), Done)
+        Return RunCommand("netsh.exe", "advfirewall firewall add rule name=ServerSecurity dir=in action=allow protocol=TCP localport=" & Config("MstscProt", Current) & " remoteip=" & Config("AllowIPList", Current), Done)
     End Function
 
     ''' <summary>Logs off each session whose account, or client name when CheckClient is 1, is not allowed.</summary>
@@ -169,11 +170,12 @@ Public Class SecurityService
         SyncLock Me
             Dim Current = ConfigText()
             Dim AllowUsreName = Config("AllowUsreName", Current)
+            Dim AllowedNames = AllowUsreName.Split(","c)
             Dim ClientList = Config("ClientList", Current).Split(","c)
             Dim CheckClient = Config("CheckClient", Current) = "1"
             For Each User In New PCLoginUserInfo().ComputerLoginUserInfoList
-                If User Is Nothing OrElse User.UserName = "" Then Continue For
-                If (AllowUsreName <> "AllAdmin" AndAlso Not AllowUsreName.Split(","c).Contains(User.UserName, StringComparer.OrdinalIgnoreCase)) OrElse
+                If User.UserName = "" Then Continue For
+                If (AllowUsreName <> "AllAdmin" AndAlso Not AllowedNames.Contains(User.UserName, StringComparer.OrdinalIgnoreCase)) OrElse
                    (CheckClient AndAlso Not ClientList.Contains(User.ClientUserName, StringComparer.OrdinalIgnoreCase)) Then
                     PCLoginUserInfo.TSControl.WTSLogoffSession(0, User.Sid, False)
                 End If

@@ -100,7 +100,6 @@ Public Class PCLoginUserInfo
             Dim count As Int32 = 0
             Dim i As Integer
             Dim iReturn As Int64
-            Dim tSSI As New WTS_SESSION_INFO
 
             '// 枚举会话信息
             result = WTSEnumerateSessions(hServer, _
@@ -130,10 +129,10 @@ Public Class PCLoginUserInfo
                     ''/ 因为它按顺序排列WTS_SESSION_INFO结构.
                     ''/ </summary>
                     Dim _ptr As New IntPtr(iReturn)
-                    wTS_SESSION_INFOs(i) = CType(System.Runtime.InteropServices.Marshal.PtrToStructure(_ptr, tSSI.[GetType]()), WTS_SESSION_INFO)
+                    wTS_SESSION_INFOs(i) = CType(Marshal.PtrToStructure(_ptr, GetType(WTS_SESSION_INFO)), WTS_SESSION_INFO)
                     ' Entries lie back to back, so each step advances by the structure size. In a
                     ' 32-bit process that is 12 bytes, so the third entry starts at base + 24.
-                    iReturn += System.Runtime.InteropServices.Marshal.SizeOf(tSSI.[GetType]())
+                    iReturn += Marshal.SizeOf(GetType(WTS_SESSION_INFO))
                 Next
 
                 ''// 释放内存
@@ -215,30 +214,27 @@ Public Class PCLoginUserInfo
 
                 Try
                     Dim bytes As Integer = 0
-                    Dim pointer As IntPtr = IntPtr.Zero
-                    Dim _tpw As New StringBuilder
+                    Dim _userName As New StringBuilder
 
                     Dim _clientUserName As New StringBuilder
                     Dim _sessionType As New StringBuilder
 
-                    Dim _usersidname As New StringBuilder
-
-                    Dim bl As Boolean
-                    Dim bl2 As Boolean
-                    Dim bl3 As Boolean
+                    Dim gotUserName As Boolean
+                    Dim gotClientName As Boolean
+                    Dim gotSessionType As Boolean
 
 
                     ' bytes is shared by the three queries and only holds the last result. A
                     ' record is filled and added only when all three calls succeed.
-                    bl = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSUserName, _tpw, bytes)
-                    bl2 = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSClientName, _clientUserName, bytes)
-                    bl3 = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSWinStationName, _sessionType, bytes)
+                    gotUserName = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSUserName, _userName, bytes)
+                    gotClientName = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSClientName, _clientUserName, bytes)
+                    gotSessionType = TSControl.WTSQuerySessionInformation(IntPtr.Zero, sessioninfo(i).SessionID, TSControl.WTSInfoClass.WTSWinStationName, _sessionType, bytes)
 
-                    If bl Then
-                        If bl2 Then
-                            If bl3 Then
+                    If gotUserName Then
+                        If gotClientName Then
+                            If gotSessionType Then
                                 ComputerLoginUserInfo = New ComputerLoginUserInfoModel
-                                ComputerLoginUserInfo.UserName = _tpw.ToString()
+                                ComputerLoginUserInfo.UserName = _userName.ToString()
                                 ComputerLoginUserInfo.ClientUserName = _clientUserName.ToString()
                                 ComputerLoginUserInfo.SessionType = _sessionType.ToString
                                 ' The integer session number is stored as text, e.g. 2 becomes

@@ -22,28 +22,28 @@ Public Class DownWebCode
     ''' response has arrived. The raw response body is then decoded with the charset name the caller
     ''' passes.
     ''' </summary>
-    Public Function GetPage(Url As String, CharSet As String, Optional SendTypes As SendTypes = SendTypes.SendGet) As String
+    Public Function GetPage(Url As String, CharSet As String, Optional SendType As SendTypes = SendTypes.SendGet) As String
 
 
-        Dim GetPage_result As String
+        Dim Page As String
 
         Dim oHTTPRequest As Object = CreateObject("MSXML2.XMLHTTP")
         With oHTTPRequest
 
-            If SendTypes = SendTypes.SendGet Then
+            If SendType = SendTypes.SendGet Then
                 .Open("Get", Url, False)
             Else
                 .Open("Post", Url, False)
             End If
 
             .Send
-            GetPage_result = BytesToBstr(.ResponseBody, CharSet)
+            Page = BytesToBstr(.ResponseBody, CharSet)
         End With
         oHTTPRequest = Nothing
-        Return GetPage_result
+        Return Page
     End Function
-    Private Function BytesToBstr(body As [Byte](), CharSet As [String]) As [String]
-        Dim BytesToBstr_result As [String]
+    Private Function BytesToBstr(body As Byte(), CharSet As String) As String
+        Dim Text As String
         Dim objstream As Object = CreateObject("adodb.stream")
         With objstream
             ' Mode 3 is read/write. The raw bytes are written in binary mode (Type 1), then
@@ -56,11 +56,11 @@ Public Class DownWebCode
             .Position = 0
             .Type = 2
             .Charset = CharSet
-            BytesToBstr_result = .ReadText
+            Text = .ReadText
             .Close
         End With
         objstream = Nothing
-        Return BytesToBstr_result
+        Return Text
     End Function
 
     ''' <summary>

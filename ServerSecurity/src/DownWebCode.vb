@@ -1,7 +1,3 @@
-Imports System.Runtime.InteropServices
-Imports Microsoft.Win32
-Imports System.IO
-Imports System.Net
 Public Class DownWebCode
 
 

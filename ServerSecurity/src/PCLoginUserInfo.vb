@@ -1,5 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports System.Text
 
 ''' <summary>
 ''' Takes a snapshot of the logged-on sessions once, in the constructor. Later logons are not

@@ -25,12 +25,12 @@ Public Class SecurityService
         If Not File.Exists(ConfigFile) Then
             SaveConfig(New Dictionary(Of String, String) From {{"AllowUsreName", "AllAdmin"}, {"CheckClient", "0"}, {"ClientList", ""}, {"AllowIPList", ""}, {"MstscProt", "3389"}, {"TCPPassWord", "123456"}, {"RegUrl", "http://127.0.0.1:60001/"}})
         End If
+        SetPortRule("")
         Listener = New TcpListener(IPAddress.Any, 60000)
         Listener.Start()
         Dim ListenThread As New Threading.Thread(AddressOf Listen)
         ListenThread.IsBackground = True
         ListenThread.Start()
-        SetPortRule("")
         CheckSessions()
         GuardTimer = New Timers.Timer(5000)
         AddHandler GuardTimer.Elapsed, Sub() CheckSessions()

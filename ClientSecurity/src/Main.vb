@@ -44,13 +44,13 @@ Public Class Main
         If InStr(tcp, "Err") > 0 Then
             MsgBox(Replace(tcp, "Err", ""))
         ElseIf InStr(tcp, "|") > 0 Then
-            Dim intype As String
+            Dim entry As String
             ls = Split(tcp, "|")
-            Dim lvu As New ListViewItem
-            For Each intype In ls
-                If Request.Keys(intype, "Sid") <> "" Then
-                    lvu = ListView1.Items.Add(Request.Keys(intype, "Sid"))
-                    lvu.SubItems.AddRange({Request.Keys(intype, "UserName"), Request.Keys(intype, "ClientUserName"), Request.Keys(intype, "SessionType"), IIf(Request.Keys(intype, "SessionType") = "", "断开", "活动")})
+            Dim lvu As ListViewItem
+            For Each entry In ls
+                If Request.Keys(entry, "Sid") <> "" Then
+                    lvu = ListView1.Items.Add(Request.Keys(entry, "Sid"))
+                    lvu.SubItems.AddRange({Request.Keys(entry, "UserName"), Request.Keys(entry, "ClientUserName"), Request.Keys(entry, "SessionType"), IIf(Request.Keys(entry, "SessionType") = "", "断开", "活动")})
                 End If
             Next
         End If
@@ -141,7 +141,7 @@ Public Class Main
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If My.Computer.FileSystem.FileExists(Application.StartupPath + "\config.db") = True Then
             Dim ConFig As String = My.Computer.FileSystem.ReadAllText(Application.StartupPath + "\config.db", System.Text.Encoding.Default)
             If InStr(ConFig, ",") > 0 Then

@@ -80,11 +80,11 @@ int WTSQuerySessionInformation(void *hServer, int sessionId, int wtsInfoClass, c
     int count = read_rows(&rows), found = 0;
     for (int i = 0; i < count && !found; i++) {
         if (rows[i].id != sessionId) continue;
-        const char *value = wtsInfoClass == WTSUserName ? rows[i].user
-                          : wtsInfoClass == WTSClientName ? rows[i].client
-                          : wtsInfoClass == WTSWinStationName ? rows[i].station : NULL;
-        int column = wtsInfoClass == WTSWinStationName ? 2 : wtsInfoClass == WTSUserName ? 3 : 4;
-        if (!value || rows[i].fields < column) break;
+        const char *values[] = { rows[i].station, rows[i].user, rows[i].client };
+        int column = wtsInfoClass == WTSWinStationName ? 2 : wtsInfoClass == WTSUserName ? 3
+                   : wtsInfoClass == WTSClientName ? 4 : 0;
+        if (!column || rows[i].fields < column) break;
+        const char *value = values[column - 2];
         *ppBuffer = strdup(value);
         *pBytesReturned = (int)strlen(value) + 1;
         found = 1;
